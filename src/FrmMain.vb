@@ -58,17 +58,18 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' Both paths get a trailing backslash so that a sibling sharing a prefix does not count:
-    ''' "C:\ab" is not inside "C:\a", since "C:\ab\" does not start with "C:\a\". The match ignores
-    ''' case, and two equal paths also return True.
+    ''' Both paths get a trailing separator of the platform (Path.DirectorySeparatorChar) so that
+    ''' a sibling sharing a prefix does not count: "/x/ab" is not inside "/x/a", since "/x/ab/" does
+    ''' not start with "/x/a/" (on Windows "C:\ab\" and "C:\a\"). The match ignores case, and two
+    ''' equal paths also return True.
     ''' </summary>
     Private Function Sondir(ByVal dir1 As String, ByVal dir2 As String) As Boolean
-        If Not dir1.EndsWith("\") Then
-            dir1 = dir1 & "\"
+        If Not dir1.EndsWith(Path.DirectorySeparatorChar) Then
+            dir1 = dir1 & Path.DirectorySeparatorChar
         End If
 
-        If Not dir2.EndsWith("\") Then
-            dir2 = dir2 & "\"
+        If Not dir2.EndsWith(Path.DirectorySeparatorChar) Then
+            dir2 = dir2 & Path.DirectorySeparatorChar
         End If
 
         If dir2.StartsWith(dir1, StringComparison.CurrentCultureIgnoreCase) Then
@@ -212,7 +213,7 @@ Public Class FrmMain
             If TreeView1.Nodes(n).Checked Then
                 i += 1
                 Try
-                    My.Computer.FileSystem.DeleteFile(TreeView1.Nodes(n).Text, _
+                    FileIO.FileSystem.DeleteFile(TreeView1.Nodes(n).Text, _
                                                 Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
                                                 rc)
                 Catch ex As Exception
@@ -222,7 +223,7 @@ Public Class FrmMain
 
             For ic As Integer = 0 To TreeView1.Nodes(n).Nodes.Count - 1
                 If TreeView1.Nodes(n).Nodes(ic).Checked Then
-                    My.Computer.FileSystem.DeleteFile(TreeView1.Nodes(n).Nodes(ic).Text, _
+                    FileIO.FileSystem.DeleteFile(TreeView1.Nodes(n).Nodes(ic).Text, _
                                                 Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
                                                 rc)
                 End If
