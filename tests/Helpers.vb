@@ -58,7 +58,6 @@ Public MustInherit Class FormTest
     ''' </summary>
     Protected Function Answer(ByVal click As Action, Optional ByRef answers As Integer = 0) As String
         Dim seen As String = Nothing
-        answers = 0
         Dim count As Integer = 0
         Using t As New Timer With {.Interval = 100}
             AddHandler t.Tick, Sub()

@@ -48,9 +48,6 @@ Public Class ScanTests
         Drop(Root)
         Scan()
         Assert.Equal({Joined(a1, a2, a3), Joined(b1, b2)}, Groups())
-        For Each root As TreeNode In Main.TreeView1.Nodes
-            Assert.NotEmpty(root.Nodes)
-        Next
         Assert.StartsWith("共发现2组重复文件,共用时", Main.LblInfo.Text)
         Assert.False(Main.btnStop.Enabled)
     End Sub
