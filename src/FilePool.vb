@@ -18,12 +18,13 @@ Public Class FilePool
                 Return fileData(pos - 1)
             Else
                 Dim size As Integer
-                ' Reads start at DataSize + 1, so positions must be requested in ascending order.
-                ' FileSize 25, UnitData 10, pos 21 reads the last 5 bytes.
+                ' Reads start at DataSize + 1 and reach at least pos, or the file end when pos lies
+                ' in its last UnitData bytes. FileSize 25, UnitData 10, DataSize 10, pos 21 reads the
+                ' last 15 bytes.
                 If pos > FileSize - UnitData Then
-                    size = FileSize - pos + 1
+                    size = FileSize - DataSize
                 Else
-                    size = UnitData
+                    size = Math.Max(UnitData, pos - DataSize)
                 End If
                 ReDim tem(size - 1)
                 ReDim Preserve fileData(DataSize + size - 1)

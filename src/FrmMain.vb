@@ -97,7 +97,8 @@ Public Class FrmMain
 
             While n >= 0
                 Dim i As Integer = ListBox1.Items.Count - 1
-                While i >= 0
+                ' Once slot n is removed from the end of the list, it has nothing left to compare.
+                While i >= 0 AndAlso n < ListBox1.Items.Count
                     If n <> i Then
                         If Sondir(ListBox1.Items.Item(i), ListBox1.Items.Item(n)) Then
                             ListBox1.Items.RemoveAt(n)
@@ -223,9 +224,12 @@ Public Class FrmMain
 
             For ic As Integer = 0 To TreeView1.Nodes(n).Nodes.Count - 1
                 If TreeView1.Nodes(n).Nodes(ic).Checked Then
-                    FileIO.FileSystem.DeleteFile(TreeView1.Nodes(n).Nodes(ic).Text, _
-                                                Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
-                                                rc)
+                    Try
+                        FileIO.FileSystem.DeleteFile(TreeView1.Nodes(n).Nodes(ic).Text, _
+                                                    Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
+                                                    rc)
+                    Catch ex As Exception
+                    End Try
                 End If
             Next
         Next

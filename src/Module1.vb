@@ -256,33 +256,39 @@ Module Module1
         Dim i As Long = 1
 
         ' File numbers 1 and 2 are fixed and must not be held by any other open file.
-        FileOpen(1, File1, OpenMode.Binary, OpenAccess.Read)
-        FileOpen(2, File2, OpenMode.Binary, OpenAccess.Read)
+        ' A failed open or read closes both, so the fixed numbers are free for the next call.
+        Try
+            FileOpen(1, File1, OpenMode.Binary, OpenAccess.Read)
+            FileOpen(2, File2, OpenMode.Binary, OpenAccess.Read)
 
-        ' Size 25 with UnitData 10 reads at positions 1, 11 and 21, and the last chunk is 5 bytes.
-        For i = 1 To size Step UnitData
-            Dim size2 As Integer
-            If UnitData > size - i + 1 Then
-                size2 = size - i + 1
-            Else
-                size2 = UnitData
-            End If
-            ReDim data1(size2 - 1)
-            ReDim data2(size2 - 1)
-            FileGet(1, data1, i)
-            FileGet(2, data2, i)
-            For Num = 0 To data1.GetUpperBound(0)
-                If data1(Num) <> data2(Num) Then
-                    FileClose(1)
-                    FileClose(2)
-                    Return False
+            ' Size 25 with UnitData 10 reads at positions 1, 11 and 21, and the last chunk is 5 bytes.
+            For i = 1 To size Step UnitData
+                Dim size2 As Integer
+                If UnitData > size - i + 1 Then
+                    size2 = size - i + 1
+                Else
+                    size2 = UnitData
                 End If
+                ReDim data1(size2 - 1)
+                ReDim data2(size2 - 1)
+                FileGet(1, data1, i)
+                FileGet(2, data2, i)
+                For Num = 0 To data1.GetUpperBound(0)
+                    If data1(Num) <> data2(Num) Then
+                        FileClose(1)
+                        FileClose(2)
+                        Return False
+                    End If
+                Next
             Next
-        Next
 
-        FileClose(1)
-        FileClose(2)
-        Return True
+            FileClose(1)
+            FileClose(2)
+            Return True
+        Catch ex As Exception
+            FileClose(1, 2)
+            Return False
+        End Try
     End Function
 
     Public Sub CreateReport()

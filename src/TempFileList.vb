@@ -19,8 +19,8 @@ Public Class TempFileList
     End Sub
 
     ''' <summary>
-    ''' Groups files by MD5 hash. Files that cannot be opened are skipped, and only hashes seen at
-    ''' least twice produce a group.
+    ''' Groups files by MD5 hash. Files that cannot be opened or read are skipped, and only hashes
+    ''' seen at least twice produce a group.
     ''' </summary>
     Public Function ScanRepeatFile() As List(Of RepeatFileList)
         Dim rtn As New List(Of RepeatFileList)
@@ -39,11 +39,16 @@ Public Class TempFileList
                 Continue For
             End Try
             ' 计算文件流的哈希值
-            hash = md5.ComputeHash(st)
-            st.Close()
+            Try
+                hash = md5.ComputeHash(st)
+            Catch ex As Exception
+                Continue For
+            Finally
+                st.Close()
+            End Try
 
-            ' Turns the hash bytes into a string so it can serve as the dictionary key.
-            hashStr = System.Text.Encoding.Default.GetString(hash)
+            ' Turns the hash bytes into hex text, one key per hash, to serve as the dictionary key.
+            hashStr = BitConverter.ToString(hash)
             ' 如果该索引存在于哈希值集合中，则添加到结果集中
             If dic.ContainsKey(hashStr) Then
                 Dim isNew As Boolean = True

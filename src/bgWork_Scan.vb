@@ -151,13 +151,15 @@ Public Class bgWork_Scan
 			Next
 
 			If _searchPattern = SearchOption.SearchAllSubDirectories Then
-				' Recursing one folder per call means a denied folder loses only its remaining
-				' files and subfolders.
+				' Recursing one folder per call means a folder that is denied or fails to read (a
+				' file gone since the listing, a path too long) loses only its remaining files and
+				' subfolders.
 				For Each SubDirName As String In My.Computer.FileSystem.GetDirectories(dirName, SearchOption.SearchTopLevelOnly)
 					getfiletolist(SubDirName)
 				Next
 			End If
 		Catch ex As System.UnauthorizedAccessException
+		Catch ex As System.IO.IOException
 		End Try
 	End Sub
 

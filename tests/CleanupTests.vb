@@ -24,6 +24,8 @@ Public Class CleanupTests
             Next
         Next
         Main.Button7.PerformClick()
+        ' A copy removed by hand since the scan cannot be deleted; the other copies still go.
+        System.IO.File.Delete(Main.TreeView1.Nodes(0).Nodes(0).Text)
         Assert.Equal("所选文件清理完毕！", Answer(AddressOf Main.Button9.PerformClick))
         Assert.Empty(Main.TreeView1.Nodes)
         For Each file As String In files

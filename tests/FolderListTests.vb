@@ -51,5 +51,9 @@ Public Class FolderListTests
         Drop(inner, ab, a)
         Main.CheckBox1.Checked = True
         Assert.Equal({ab, a}, Listed())
+        Main.CheckBox1.Checked = False
+        Drop(inner)
+        Main.CheckBox1.Checked = True
+        Assert.Equal({ab, a}, Listed())
     End Sub
 End Class

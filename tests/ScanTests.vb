@@ -50,6 +50,14 @@ Public Class ScanTests
         Assert.Equal({Joined(a1, a2, a3), Joined(b1, b2)}, Groups())
         Assert.StartsWith("共发现2组重复文件,共用时", Main.LblInfo.Text)
         Assert.False(Main.btnStop.Enabled)
+        ' A folder deleted during its scan, once its 47th file shows, costs only its own files.
+        Dim gone As String = Path.Combine(Root, "gone")
+        For i As Integer = 1 To 50
+            Put("gone/f" & i, "gone!")
+        Next
+        AddHandler Main.LblInfo.TextChanged, Sub() If Main.LblInfo.Text.StartsWith(gone) AndAlso Directory.Exists(gone) Then Directory.Delete(gone, True)
+        Scan()
+        Assert.Equal({Joined(a1, a2, a3), Joined(b1, b2)}, Groups())
     End Sub
 
     <Fact>
