@@ -45,7 +45,7 @@ Public Class FrmMain
         Return True
     End Function
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFolder.Click
+    Private Sub btnAddFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFolder.Click
         Dim i As Integer = 0
         Using FBD As New FolderBrowserDialog
             FBD.Description = "请选择要扫描的文件夹"
@@ -79,7 +79,7 @@ Public Class FrmMain
         Return False
     End Function
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteFolder.Click
+    Private Sub btnDeleteFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteFolder.Click
         Try
             ' With nothing selected, SelectedIndex is -1 and the resulting exception is swallowed.
             ListBox1.Items.RemoveAt(ListBox1.SelectedIndex)
@@ -131,7 +131,7 @@ Public Class FrmMain
 
     Private WithEvents bgWork As bgWork_Scan
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnScan.Click
+    Private Sub btnScan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnScan.Click
         If ListBox1.Items.Count = 0 Then
             MsgBox("请先选择要扫描的目录!", MsgBoxStyle.Information)
             Return
@@ -158,7 +158,7 @@ Public Class FrmMain
         bgWork.Start()
     End Sub
 
-    Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
+    Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
         Application.Exit()
     End Sub
 
@@ -258,11 +258,11 @@ Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
+    Private Sub btnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelp.Click
         FrmAbout.ShowDialog()
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
+    Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
         btnStop.Enabled = False
         ' complete() then fills the tree from whatever RepeatList already holds.
         If Not bgWork Is Nothing Then
@@ -366,7 +366,7 @@ Public Class FrmMain
     Private Sub FrmMain_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' btnStop is enabled only while a scan runs, so closing mid-scan stops it first.
         If btnStop.Enabled Then
-            Button4_Click(btnStop, e)
+            btnStop_Click(btnStop, e)
         End If
     End Sub
 End Class
