@@ -46,13 +46,11 @@ Public Class FrmMain
     End Function
 
     Private Sub btnAddFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddFolder.Click
-        Dim i As Integer = 0
         Using FBD As New FolderBrowserDialog
             FBD.Description = "请选择要扫描的文件夹"
             FBD.ShowNewFolderButton = True
             If FBD.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                Dim dir As String = FBD.SelectedPath
-                AddDir(dir, True)
+                AddDir(FBD.SelectedPath, True)
             End If
         End Using
     End Sub
@@ -140,20 +138,18 @@ Public Class FrmMain
         btnScan.Enabled = False
         btnStop.Enabled = True
 
-        Dim Filetype() As String = TextBox1.Text.Split(";"c)
         Dim Option1 As FileIO.SearchOption
         If CheckBox1.Checked Then
             Option1 = FileIO.SearchOption.SearchAllSubDirectories
         Else
             Option1 = FileIO.SearchOption.SearchTopLevelOnly
         End If
-        btnStop.Enabled = True
         bgWork = New bgWork_Scan
         For Each item As Object In ListBox1.Items
             bgWork.ScanFolders.Add(item)
         Next
 
-        bgWork.FileTypes = Filetype
+        bgWork.FileTypes = TextBox1.Text.Split(";"c)
         bgWork.SearchPattern = Option1
         bgWork.Start()
     End Sub
@@ -195,9 +191,6 @@ Public Class FrmMain
     End Sub
 
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
-        Dim i As Integer = 0
-        Dim sp As Int64 = 0
-
         If TreeView1.Nodes.Count = 0 Then
             MsgBox("无重复文件！", MsgBoxStyle.Information)
             Return
@@ -212,7 +205,6 @@ Public Class FrmMain
 
         For n As Integer = 0 To TreeView1.Nodes.Count - 1
             If TreeView1.Nodes(n).Checked Then
-                i += 1
                 Try
                     FileIO.FileSystem.DeleteFile(TreeView1.Nodes(n).Text, _
                                                 Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
@@ -240,8 +232,7 @@ Public Class FrmMain
 
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
         Try
-            Dim fn As String = TreeView1.SelectedNode.Text
-            Process.Start(fn)
+            Process.Start(TreeView1.SelectedNode.Text)
         Catch ex As Exception
         End Try
 
@@ -249,11 +240,8 @@ Public Class FrmMain
 
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
         Try
-            Dim fn As String = TreeView1.SelectedNode.Text
-            Dim fp As String = System.IO.Path.GetDirectoryName(fn)
-            Dim f As String = System.IO.Path.GetFileName(fn)
             ' "/select," opens the containing folder with the file highlighted.
-            Process.Start("Explorer.exe", "/select," & fn)
+            Process.Start("Explorer.exe", "/select," & TreeView1.SelectedNode.Text)
         Catch ex As Exception
         End Try
     End Sub

@@ -3,7 +3,6 @@ Option Strict On
 Imports System.Collections.Generic
 Imports System.IO
 Imports System.Security.Cryptography
-Imports System.Text
 
 ''' <summary>
 ''' Holds the paths of files that share one size, so Size is also the number of bytes to compare in
@@ -13,7 +12,6 @@ Public Class TempFileList
     Public Size As Long
     Public Files As New List(Of String)
     Public Sub New(ByVal fileName As String, ByVal size As Long)
-        Me.Files.Clear()
         Me.Files.Add(fileName)
         Me.Size = size
     End Sub
@@ -113,7 +111,7 @@ Public Class TempFileList
     ''' Any open or read error counts as not equal.
     ''' </summary>
     Public Shared Function CompareFile(ByVal file1 As String, ByVal file2 As String, ByVal size As Long) As Boolean
-        Dim bt1(-1) As Byte, bt2(-1) As Byte, i As Long = 1
+        Dim i As Long = 1
         Dim st1, st2 As FileStream
         st1 = Nothing
         st2 = Nothing
