@@ -218,32 +218,29 @@ Module Module1
         Return True
     End Function
 
-    Public Function CompareFile2(ByVal file1 As String, ByVal file2 As String, ByVal size As Long, ByVal unitDate As Integer) As Boolean
-        Dim data1() As Byte = New Byte() {}
-        Dim data2() As Byte = New Byte() {}
-
+    Public Function CompareFile2(ByVal file1 As String, ByVal file2 As String, ByVal size As Long, ByVal unitData As Integer) As Boolean
         Dim i As Long = 1
-        Dim Path1 As System.IO.FileStream = Nothing
-        Dim Path2 As System.IO.FileStream = Nothing
+        Dim st1 As System.IO.FileStream = Nothing
+        Dim st2 As System.IO.FileStream = Nothing
 
         Try
             ' The stream buffer size is the chunk size passed in. Every exit path closes both
             ' streams.
-            Path1 = New System.IO.FileStream(file1, IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, unitDate)
-            Path2 = New System.IO.FileStream(file2, IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, unitDate)
+            st1 = New System.IO.FileStream(file1, IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, unitData)
+            st2 = New System.IO.FileStream(file2, IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read, unitData)
             For i = 1 To size
-                If Path1.ReadByte() <> Path2.ReadByte() Then
-                    Path1.Close()
-                    Path2.Close()
+                If st1.ReadByte() <> st2.ReadByte() Then
+                    st1.Close()
+                    st2.Close()
                     Return False
                 End If
             Next
-            Path1.Close()
-            Path2.Close()
+            st1.Close()
+            st2.Close()
             Return True
         Catch ex As Exception
-            If Path1 IsNot Nothing Then Path1.Close()
-            If Path2 IsNot Nothing Then Path2.Close()
+            If st1 IsNot Nothing Then st1.Close()
+            If st2 IsNot Nothing Then st2.Close()
             Return False
         End Try
     End Function
