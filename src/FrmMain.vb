@@ -138,11 +138,11 @@ Public Class FrmMain
         btnScan.Enabled = False
         btnStop.Enabled = True
 
-        Dim Option1 As FileIO.SearchOption
+        Dim searchOption As FileIO.SearchOption
         If CheckBox1.Checked Then
-            Option1 = FileIO.SearchOption.SearchAllSubDirectories
+            searchOption = FileIO.SearchOption.SearchAllSubDirectories
         Else
-            Option1 = FileIO.SearchOption.SearchTopLevelOnly
+            searchOption = FileIO.SearchOption.SearchTopLevelOnly
         End If
         bgWork = New bgWork_Scan
         For Each item As Object In ListBox1.Items
@@ -150,7 +150,7 @@ Public Class FrmMain
         Next
 
         bgWork.FileTypes = TextBox1.Text.Split(";"c)
-        bgWork.SearchPattern = Option1
+        bgWork.SearchOption = searchOption
         bgWork.Start()
     End Sub
 

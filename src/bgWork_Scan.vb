@@ -19,7 +19,7 @@ Public Class bgWork_Scan
 	Private _scanFolders As New List(Of String)		'扫描目录
 	Private _scanList As New List(Of TempFileList)	'文件列表
 	Private _fileTypes As String()					'文件类型
-	Private _searchPattern As SearchOption			'是否搜索子文件夹
+	Private _searchOption As SearchOption			'是否搜索子文件夹
 
 	Private _bgThread As Thread						'后台扫描线程
 	Private _fileCount As Integer					'文件数量
@@ -46,12 +46,12 @@ Public Class bgWork_Scan
 		End Get
 	End Property
 
-	Public Property SearchPattern() As SearchOption
+	Public Property SearchOption() As SearchOption
 		Set(ByVal Value As SearchOption)
-			_searchPattern = Value
+			_searchOption = Value
 		End Set
 		Get
-			Return _searchPattern
+			Return _searchOption
 		End Get
 	End Property
 
@@ -150,7 +150,7 @@ Public Class bgWork_Scan
 				End If
 			Next
 
-			If _searchPattern = SearchOption.SearchAllSubDirectories Then
+			If _searchOption = SearchOption.SearchAllSubDirectories Then
 				' Recursing one folder per call means a folder that is denied or fails to read (a
 				' file gone since the listing, a path too long) loses only its remaining files and
 				' subfolders.
